@@ -38,7 +38,7 @@
 
         ending = My.Computer.FileSystem.GetFileInfo(dname)
         ' One temp file beside the source, rewritten for each hit.
-        thjp = ending.DirectoryName & "\$crw_tmp.jpg"
+        thjp = System.IO.Path.Combine(ending.DirectoryName, "$crw_tmp.jpg")
         jpgf = fileContents.Length
         If jpgf < 100 Then Exit Sub
         crcnt = 0
@@ -72,7 +72,7 @@
                     ' hit at 5000 is saved as "IMG_1_5000.jpg".
                     outname = Replace(outname, ending.Extension, "_")
                     outname = outname & i
-                    My.Computer.FileSystem.WriteAllBytes(ending.DirectoryName & "\" & outname & ".jpg", part, False)
+                    My.Computer.FileSystem.WriteAllBytes(System.IO.Path.Combine(ending.DirectoryName, outname & ".jpg"), part, False)
                     Label5.Text = "gepeichert als: " & outname & ".jpg"
                     Label5.Refresh()
                 End If

@@ -24,6 +24,7 @@ Public Class thmerzeug
             .add(My.Resources.ARBPL)
         End With
         Me.TreeFiles.ImageList = imgList
+        Me.TreeFiles.PathSeparator = System.IO.Path.DirectorySeparatorChar
         Me.Height = My.Settings.thmy
         Me.Width = My.Settings.thmx
     End Sub
@@ -101,7 +102,7 @@ Public Class thmerzeug
                 Label1.Refresh()
                 thmflag = False
             End If
-            thmfile = (lfile.DirectoryName & "\" & System.IO.Path.GetFileNameWithoutExtension(lfile.FullName) & ".THM")
+            thmfile = System.IO.Path.Combine(lfile.DirectoryName, System.IO.Path.GetFileNameWithoutExtension(lfile.FullName) & ".THM")
             thmex = My.Computer.FileSystem.FileExists(thmfile)
             If thmex Then
                 Label1.Text = "Status: " & lfile.Name & " nicht verarbeitet, .THM ist schon vorhanden"
@@ -250,7 +251,7 @@ Public Class thmerzeug
 
         For x = 0 To (SelectedCount - 1)
             lfile = lstFiles.SelectedItems.Item(x)
-            My.Computer.FileSystem.DeleteFile(lfile.FullName, FileIO.UIOption.OnlyErrorDialogs, _
+            FileIO.FileSystem.DeleteFile(lfile.FullName, FileIO.UIOption.OnlyErrorDialogs, _
                     FileIO.RecycleOption.SendToRecycleBin)
 
         Next
@@ -305,7 +306,7 @@ Public Class thmerzeug
                 Dim subsubDir As System.IO.DirectoryInfo
                 Dim subsubdirectoryArray() As System.IO.FileSystemInfo
                 Try
-                    subsubDir = New System.IO.DirectoryInfo(dirNode.FullPath & "\" & dir.Name)
+                    subsubDir = New System.IO.DirectoryInfo(System.IO.Path.Combine(dirNode.FullPath, dir.Name))
                     subsubdirectoryArray = subsubDir.GetFileSystemInfos
                     dirInfo.GetDirectories(dir.Name)
                     ' A "*" is added only when the child has a subfolder, so empty folders show no

@@ -180,12 +180,12 @@ Public Class thmerzeug
         ' past a folder that cannot be read, which leaves the list empty.
         lastnode.Node.ForeColor = Color.Black
         lastnode.Node.BackColor = bkcol
-        d = New DirectoryInfo(e.Node.FullPath)
+        d = New DirectoryInfo(NodePath(e.Node))
         lstFiles.Items.Clear()
         If crwflag Then lstFiles.Items.AddRange(d.GetFiles("*.crw"))
         If thmflag Then lstFiles.Items.AddRange(d.GetFiles("*.thm"))
         ' The watcher's Path also records the current folder for filelst.
-        FolderWatcher.Path = e.Node.FullPath
+        FolderWatcher.Path = NodePath(e.Node)
         e.Node.ForeColor = Color.Red
         e.Node.BackColor = Color.BlanchedAlmond
         lastnode = e
@@ -291,11 +291,16 @@ Public Class thmerzeug
         lstFiles.Items.Clear()
     End Sub
 
+    Private Function NodePath(ByVal node As TreeNode) As String
+        ' FullPath puts a separator after the drive, which ends with one already ("C:\", "/").
+        Return node.FullPath.Replace(TreeFiles.PathSeparator & TreeFiles.PathSeparator, TreeFiles.PathSeparator)
+    End Function
+
     Private Sub Fill(ByVal dirNode As TreeNode)
 
         ' Adds the folders of the given node
 
-        Dim dirInfo As New DirectoryInfo(dirNode.FullPath)
+        Dim dirInfo As New DirectoryInfo(NodePath(dirNode))
 
         Try
 
@@ -306,7 +311,7 @@ Public Class thmerzeug
                 Dim subsubDir As System.IO.DirectoryInfo
                 Dim subsubdirectoryArray() As System.IO.FileSystemInfo
                 Try
-                    subsubDir = New System.IO.DirectoryInfo(System.IO.Path.Combine(dirNode.FullPath, dir.Name))
+                    subsubDir = New System.IO.DirectoryInfo(System.IO.Path.Combine(NodePath(dirNode), dir.Name))
                     subsubdirectoryArray = subsubDir.GetFileSystemInfos
                     dirInfo.GetDirectories(dir.Name)
                     ' A "*" is added only when the child has a subfolder, so empty folders show no

@@ -41,6 +41,11 @@ Friend Class Program
     ''' <summary>Runs action on a window thread, with its dialogs answered.</summary>
     Public Sub OnWindowThread(action As Action)
         Dim t As New Thread(Sub()
+                                ' Mono hands the posts of background workers to the window thread
+                                ' that made the first one; here each run is a new process.
+                                Dim invoker As New Control()
+                                invoker.CreateControl()
+                                GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, invoker)
                                 Try
                                     WhileAnswering(action)
                                 Catch ex As Exception
@@ -60,8 +65,11 @@ Friend Class Program
             Dim kind As String = f.GetType().Name
             Dim window As Boolean = kind <> "MessageBoxForm" AndAlso kind <> "DialogForm"
             If window AndAlso Not TypeOf f Is main AndAlso Not (answers.Count > 0 AndAlso TypeOf answers.Peek() Is Action(Of Form)) Then Continue For
-            ' A dialog closes when it is answered, and a file dialog shows the same window again.
-            If window Then seen.Add(f)
+            ' A dialog closes when it is answered; a window is answered again when it is shown again.
+            If window Then
+                seen.Add(f)
+                AddHandler f.VisibleChanged, Sub() If Not f.Visible Then seen.Remove(f)
+            End If
             Try
                 If TypeOf f Is main Then
                     If test IsNot Nothing Then WhileAnswering(Sub() test(DirectCast(f, main)))

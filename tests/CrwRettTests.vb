@@ -1,5 +1,4 @@
 Public Class CrwRettTests
-    Private Const ExiftoolPath As String = "/usr/bin/exiftool"
     Private ReadOnly folder As String = NewFolder()
     Private ReadOnly source As String = Path.Combine(folder, "img_1.crw")
     Private ReadOnly rawPart As Byte() = CrwHeader().Concat(Filler(4000)).ToArray()

@@ -1,5 +1,7 @@
 ''' <summary>Input files that the tests make.</summary>
 Friend Module Files
+    ''' <summary>The real exiftool, as the user picks it at the first start.</summary>
+    Public Const ExiftoolPath As String = "/usr/bin/exiftool"
 
     Public Function NewFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "crwtest" & Guid.NewGuid().ToString("N").Substring(0, 8))
@@ -59,7 +61,7 @@ Friend Module Files
 
     ''' <summary>Runs the real exiftool and returns what it prints.</summary>
     Public Function Exiftool(arguments As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo("/usr/bin/exiftool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Using p As Process = Process.Start(New ProcessStartInfo(ExiftoolPath, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim output As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
             Return output

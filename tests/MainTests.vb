@@ -1,5 +1,4 @@
 Public Class MainTests
-    Private Const ExiftoolPath As String = "/usr/bin/exiftool"
 
     <Fact>
     Public Sub StartAsksForExiftoolUntilAPathIsStored()

@@ -1,5 +1,4 @@
 Public Class ThmTests
-    Private Const ExiftoolPath As String = "/usr/bin/exiftool"
     Private ReadOnly folder As String = NewFolder()
 
     ''' <summary>Opens the folder in the tree as a user does: from the drive, folder by folder.</summary>

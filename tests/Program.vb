@@ -9,6 +9,7 @@ Friend Class Program
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly answers As New Queue(Of Object)
     Private ReadOnly seen As New List(Of Form)
+    Private ReadOnly shownAt As New Dictionary(Of Form, DateTime)
     Private test As Action(Of main)
     Private failure As Exception
 
@@ -62,6 +63,14 @@ Friend Class Program
             Dim kind As String = f.GetType().Name
             Dim window As Boolean = kind <> "MessageBoxForm" AndAlso kind <> "DialogForm"
             If window AndAlso Not TypeOf f Is main AndAlso Not (answers.Count > 0 AndAlso TypeOf answers.Peek() Is Action(Of Form)) Then Continue For
+            ' Mono's file dialog makes thumbnails of the folder's pictures on a thread that holds a
+            ' lock while it waits for the window thread, and closing the dialog takes that lock; so
+            ' the window thread serves that thread for a while before the dialog is answered.
+            If kind = "DialogForm" Then
+                If Not shownAt.ContainsKey(f) Then shownAt(f) = DateTime.Now
+                If DateTime.Now - shownAt(f) < TimeSpan.FromMilliseconds(500) Then Continue For
+                shownAt.Remove(f)
+            End If
             ' A dialog closes when it is answered; a window is answered again when it is shown again.
             If window Then
                 seen.Add(f)
@@ -89,7 +98,7 @@ Friend Class Program
                     End If
                 End If
             Catch ex As Exception
-                        If failure Is Nothing Then failure = ex
+                If failure Is Nothing Then failure = ex
                 If Not f.IsDisposed Then f.Close()
             End Try
         Next

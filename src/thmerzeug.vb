@@ -182,8 +182,8 @@ Public Class thmerzeug
         lastnode.Node.BackColor = bkcol
         d = New DirectoryInfo(NodePath(e.Node))
         lstFiles.Items.Clear()
-        If crwflag Then lstFiles.Items.AddRange(d.GetFiles("*.crw"))
-        If thmflag Then lstFiles.Items.AddRange(d.GetFiles("*.thm"))
+        If crwflag Then lstFiles.Items.AddRange(Array.FindAll(d.GetFiles(), Function(f) f.Extension.ToUpper = ".CRW"))
+        If thmflag Then lstFiles.Items.AddRange(Array.FindAll(d.GetFiles(), Function(f) f.Extension.ToUpper = ".THM"))
         ' The watcher's Path also records the current folder for filelst.
         FolderWatcher.Path = NodePath(e.Node)
         e.Node.ForeColor = Color.Red
@@ -197,8 +197,8 @@ Public Class thmerzeug
         On Error Resume Next
         d = New DirectoryInfo(FolderWatcher.Path)
         lstFiles.Items.Clear()
-        If crwflag Then lstFiles.Items.AddRange(d.GetFiles("*.crw"))
-        If thmflag Then lstFiles.Items.AddRange(d.GetFiles("*.thm"))
+        If crwflag Then lstFiles.Items.AddRange(Array.FindAll(d.GetFiles(), Function(f) f.Extension.ToUpper = ".CRW"))
+        If thmflag Then lstFiles.Items.AddRange(Array.FindAll(d.GetFiles(), Function(f) f.Extension.ToUpper = ".THM"))
         ' A tinted background shows that one file type is hidden.
         If crwflag And thmflag Then
             lstFiles.BackColor = bkcol

@@ -23,15 +23,15 @@ Public Class ThmTests
 
     <Fact>
     Public Sub MakesThmsForSelectedCrwsWithoutOne()
-        File.WriteAllBytes(Path.Combine(folder, "a.crw"), Crw({&H2005S, &H2007S, &H80AS}, Filler(100), Jpeg(300, 200), Text.Encoding.ASCII.GetBytes("Canon" & vbNullChar & "Canon EOS 10D" & vbNullChar)))
+        File.WriteAllBytes(Path.Combine(folder, "A.CRW"), Crw({&H2005S, &H2007S, &H80AS}, Filler(100), Jpeg(300, 200), Text.Encoding.ASCII.GetBytes("Canon" & vbNullChar & "Canon EOS 10D" & vbNullChar)))
         File.WriteAllBytes(Path.Combine(folder, "b.crw"), Crw({&H2005S}, Filler(100)))
         File.WriteAllBytes(Path.Combine(folder, "c.crw"), Crw({&H2005S}, Filler(100)))
         File.WriteAllBytes(Path.Combine(folder, "c.THM"), Filler(10))
         File.WriteAllBytes(Path.Combine(folder, "d.thm"), Filler(10))
         InThmWindow(Sub(t)
                         ChooseFolder(t)
-                        Assert.Equal({"a.crw", "b.crw", "c.crw", "d.thm"}, Listed(t))
-                        For i = 0 To 3
+                        Assert.Equal({"A.CRW", "b.crw", "c.crw", "c.THM", "d.thm"}, Listed(t))
+                        For i = 0 To 4
                             t.lstFiles.SetSelected(i, True)
                         Next
                         t.Button2.PerformClick()
@@ -40,15 +40,16 @@ Public Class ThmTests
                         Loop
                         Assert.Equal("Status: d.thm kann nicht verarbeitet werden", t.Label1.Text)
                         Assert.Equal(0, t.lstFiles.SelectedItems.Count)
+                        Assert.Equal({"A.CRW", "A.THM", "b.crw", "b.THM", "c.crw", "c.THM", "d.thm"}, Listed(t))
                         t.Button1.PerformClick()
                     End Sub)
-        For Each name In {"a.THM", "b.THM"}
+        For Each name In {"A.THM", "b.THM"}
             Using thm As Image = Image.FromFile(Path.Combine(folder, name))
                 Assert.Equal(New Size(150, 100), thm.Size)
                 Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, thm.RawFormat.Guid)
             End Using
         Next
-        Assert.Contains("Canon EOS 10D", Exiftool("-s -Model """ & Path.Combine(folder, "a.THM") & """"))
+        Assert.Contains("Canon EOS 10D", Exiftool("-s -Model """ & Path.Combine(folder, "A.THM") & """"))
         Assert.Equal(Filler(10), File.ReadAllBytes(Path.Combine(folder, "c.THM")))
         Assert.Equal(Filler(10), File.ReadAllBytes(Path.Combine(folder, "d.thm")))
     End Sub

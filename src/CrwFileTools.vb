@@ -101,6 +101,7 @@ Module CrwFileTools
                 erg = erg + starttiff(merker)
             Next merker
             If erg <> 745 Then
+                raw.Close()
                 Return die_Datei1
             End If
             '"offset address of root directory" incl. Entry Anzahl:
@@ -114,6 +115,7 @@ Module CrwFileTools
             raw.BaseStream.Position = 26 + opt
             wort = raw.ReadInt16()
             If wort = 0 Then
+                raw.Close()
                 Return die_Datei1
             End If
             ' Only six entries fit in info; further entries are ignored.
@@ -137,6 +139,7 @@ Module CrwFileTools
                 info(merker, 2) = raw.ReadInt32()
             Next merker
             If N = 255 Then
+                raw.Close()
                 Return die_Datei1
             End If
             ' The size must be positive, the offset non-negative and the block must end inside the
@@ -179,6 +182,7 @@ Module CrwFileTools
             Next merker
             If erg <> 745 Then
                 MsgBox("Datei ist keine CRW-Datei.")
+                raw.Close()
                 Exit Sub
             End If
             '"offset address of root directory":

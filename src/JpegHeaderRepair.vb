@@ -10,7 +10,7 @@ Module JpegHeaderRepair
         stop2 = False
         Dim ret As DialogResult
         Dim myjpgexif() As Byte
-        ' Intact input, or a cancelled search, returns the input array itself.
+        ' Intact input, or an ended search, returns the input array itself.
         myjpgexif = ein
         Dim iende As Long
         iende = ein.Length
@@ -80,7 +80,7 @@ Module JpegHeaderRepair
             End If
 
             ' ret stays 0 when no question was asked, so the search goes on.
-            If ret <> vbCancel Then
+            If ret <> vbOK Then
 
                 iende2 = j
                 Do Until stop1 Or stop2
@@ -105,9 +105,10 @@ Module JpegHeaderRepair
                 Else
                     MsgBox("Das Dateiende der eingebetteten jpg-Daten ist beschädigt.", vbOKOnly)
                     j = iende2
+                    stop2 = False
                     ' The end is taken as the first run of 16 equal bytes after the scan start,
                     ' read as padding.
-                    Do Until stop1
+                    Do Until stop1 Or stop2
                         fuellbyte = ausgabe(j)
                         anzahl = 0
 
@@ -122,7 +123,7 @@ Module JpegHeaderRepair
                         End If
 
                         If j = iende - 16 Then
-                            stop1 = True
+                            stop2 = True
                         End If
 
                         j = j + 1

@@ -6,7 +6,7 @@ Public Class crwrett
 
 
         'here we rock and roll Yeah
-        On Error Resume Next
+        On Error GoTo Fehler
         Dim pb As Integer = 0
         ' Val reads the leading number; text without one gives 0, which ends here like an empty
         ' box.
@@ -71,6 +71,10 @@ Public Class crwrett
         DialogResult = System.Windows.Forms.DialogResult.OK
         My.Settings.chkbxthm = CheckBox1.Checked
         Me.Close()
+        Exit Sub
+Fehler:
+        Label3.Text = ""
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
 
     End Sub
 
@@ -90,7 +94,8 @@ Public Class crwrett
         Label2.Text = jpgname
         Label2.Refresh()
 
-        Dim MyImage As Image = Image.FromFile(jpgname)
+        Dim MyImage As Image = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(jpgname)))
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = MyImage
 
         Dim shortname As String = System.IO.Path.GetFileNameWithoutExtension(jpgname)

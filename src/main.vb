@@ -9,7 +9,7 @@
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.ShowDialog()
         dname = OpenFileDialog1.FileName
-        If dname = "" Then Exit Sub
+        If dname = "" Then fileContents = Nothing : Exit Sub
         Label1.Text = "geladen: " & dname
         fileContents = My.Computer.FileSystem.ReadAllBytes(dname)
         Dim sizz As Long = fileContents.Length
@@ -56,6 +56,7 @@
                 ReDim part(jpgf - i - 1) : Array.Copy(fileContents, i, part, 0, jpgf - i)
                 part = JpegHeaderRepair.headerjpg(part)
                 My.Computer.FileSystem.WriteAllBytes(thjp, part, False)
+                jpgzwischen = Nothing
                 jpgzwischen = System.Drawing.Image.FromFile(thjp)
                 PictureBox1.Image = jpgzwischen
                 Dim mb As MsgBoxResult = MsgBox("Gefundene Daten in eine Datei speichern?", MsgBoxStyle.OkCancel)
@@ -72,8 +73,9 @@
                     ' hit at 5000 is saved as "IMG_1_5000.jpg".
                     outname = Replace(outname, ending.Extension, "_")
                     outname = outname & i
+                    Err.Clear()
                     My.Computer.FileSystem.WriteAllBytes(System.IO.Path.Combine(ending.DirectoryName, outname & ".jpg"), part, False)
-                    Label5.Text = "gepeichert als: " & outname & ".jpg"
+                    If Err.Number = 0 Then Label5.Text = "gepeichert als: " & outname & ".jpg" Else MsgBox(Err.Description, MsgBoxStyle.Critical)
                     Label5.Refresh()
                 End If
             End If
@@ -127,8 +129,7 @@
             OpenFileDialog1.FileName = "exiftool.exe"
             OpenFileDialog1.CheckFileExists = True
             OpenFileDialog1.Title = "Pfad zum ExifTool festlegen"
-            OpenFileDialog1.ShowDialog()
-            My.Settings.exiftool = OpenFileDialog1.FileName
+            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then My.Settings.exiftool = OpenFileDialog1.FileName
         End If
 
     End Sub

@@ -121,6 +121,7 @@ Public Class thmerzeug
                     jpeg = My.Resources.nopic
 
                 End If
+                If PreviewBox.Image IsNot Nothing Then PreviewBox.Image.Dispose()
                 PreviewBox.Image = jpeg
                 PreviewBox.Refresh()
                 Application.DoEvents()
@@ -130,10 +131,13 @@ Public Class thmerzeug
                 ' Drawing one pixel past the 150x100 bitmap stretches the image so its last row
                 ' and column reach the edge.
                 g.DrawImage(b, 0, 0, B2.Width + 1, B2.Height + 1)
+                g.Dispose()
+                b.Dispose()
                 jpeg = B2
                 ' The JPEG must exist before the command runs, because the tool writes the tags
                 ' into this file in place.
                 jpeg.Save(thmfile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                B2.Dispose()
                 Application.DoEvents()
                 ' create the thm
                 cl = My.Settings.exiftool & " -tagsfromfile """ _
@@ -171,6 +175,7 @@ Public Class thmerzeug
 
     Private Sub BackgW1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgW1.RunWorkerCompleted
         BackgW1flag = False
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Critical, "ExifTool")
     End Sub
 
     Private Sub treeFiles_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeFiles.AfterSelect

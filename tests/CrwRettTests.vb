@@ -74,4 +74,28 @@ Public Class CrwRettTests
         Assert.Contains("ThumbnailFileName               : img_1.THM", tags)
         Assert.True(Program.StoredSettings().chkbxthm)
     End Sub
+
+    <Fact>
+    Public Sub RescueThatFailsSaysSoAndStaysOpen()
+        Dim target As String = Path.Combine(folder, "new.crw")
+        Dim stayedOpen As Boolean = False
+        Dim dialog As New Action(Of Form)(Sub(f)
+                                              Dim d As crwrett = DirectCast(f, crwrett)
+                                              d.CheckBox1.Checked = False
+                                              d.Button1.PerformClick()
+                                              ' A position past the end of the loaded file.
+                                              d.TextBox2.Text = "99999"
+                                              d.OK_Button.PerformClick()
+                                              stayedOpen = d.Visible
+                                              d.Cancel_Button.PerformClick()
+                                          End Sub)
+        Dim p As New Program(source, dialog, jpgFile, target, "OK")
+        p.Start(ExiftoolPath, Sub(m)
+                                  m.Button5.PerformClick()
+                                  m.Button3.PerformClick()
+                              End Sub)
+        Assert.True(stayedOpen)
+        Assert.Single(p.Messages)
+        Assert.False(File.Exists(target))
+    End Sub
 End Class

@@ -26,10 +26,10 @@ Public Class JpegHeaderRepairTests
     End Sub
 
     <Fact>
-    Public Sub WithoutImageDataACancelledSearchGivesTheDataBack()
+    Public Sub WithoutImageDataAnEndedSearchGivesTheDataBack()
         Dim noImage As Byte() = New Byte() {255, 216, 255, 219}.Concat(Filler(200)).ToArray()
         Dim result As Byte() = Nothing
-        Dim p As New Program("Cancel")
+        Dim p As New Program("OK")
         p.OnWindowThread(Sub() result = JpegHeaderRepair.headerjpg(noImage))
         Assert.Equal("Die Datei enthält wahrscheinlich keine Bilddaten. Suche beenden?", p.Messages.Single())
         Assert.Same(noImage, result)

@@ -18,16 +18,20 @@ Public Class MainTests
     <Fact>
     Public Sub OpenDamagedCrwShowsNameAndSize()
         Dim file As String = Path.Combine(NewFolder(), "img_1.crw")
-        IO.File.WriteAllBytes(file, Filler(3000))
-        Dim p As New Program("", file)
+        IO.File.WriteAllBytes(file, Filler(3000).Concat(Jpeg(16, 16)).ToArray())
+        Dim p As New Program("", file, "")
         p.Start(ExiftoolPath, Sub(m)
                                   m.Button5.PerformClick()
                                   Assert.False(m.Button3.Enabled)
                                   Assert.Null(m.fileContents)
                                   m.Button5.PerformClick()
                                   Assert.Equal("geladen: " & file, m.Label1.Text)
-                                  Assert.Equal("gelesen: 3000 Byte", m.Label2.Text)
+                                  Assert.Equal("gelesen: " & New FileInfo(file).Length & " Byte", m.Label2.Text)
                                   Assert.True(m.Button3.Enabled)
+                                  ' A cancelled dialog leaves no file loaded, so there is nothing to scan.
+                                  m.Button5.PerformClick()
+                                  m.Button1.PerformClick()
+                                  Assert.Equal("kein jpg gefunden", m.Label4.Text)
                               End Sub)
     End Sub
 
@@ -36,14 +40,21 @@ Public Class MainTests
         Dim folder As String = NewFolder()
         Dim file As String = Path.Combine(folder, "img_1.crw")
         Dim damaged As Byte() = DamagedJpeg(64, 48)
-        IO.File.WriteAllBytes(file, Filler(5000).Concat(damaged).Concat(Filler(700)).ToArray())
-        Dim p As New Program(file, "OK")
+        ' A second hit holds no picture, so the box must not show the first one, disposed by then;
+        ' and a folder stands where its file would be saved.
+        Dim noPicture As Byte() = {255, 216, 255, 219, 0, 4, 1, 2, 255, 218, 0, 2, 17, 34, 51, 255, 217}
+        Dim second As Integer = 5700 + damaged.Length
+        Directory.CreateDirectory(Path.Combine(folder, "img_1_" & second & ".jpg"))
+        IO.File.WriteAllBytes(file, Filler(5000).Concat(damaged).Concat(Filler(700)).Concat(noPicture).Concat(Filler(300)).ToArray())
+        Dim p As New Program(file, "OK", "OK", "OK")
         p.Start(ExiftoolPath, Sub(m)
                                   m.Button5.PerformClick()
                                   m.Button1.PerformClick()
-                                  Assert.Equal("jpg - Signatur gefunden bei: 5000", m.Label4.Text)
-                                  Assert.Equal("verarbeitet: " & (5700 + damaged.Length) & " Byte", m.Label3.Text)
+                                  Assert.Equal("jpg - Signatur gefunden bei: " & second, m.Label4.Text)
+                                  Assert.Equal("gepeichert als: img_1_5000.jpg", m.Label5.Text)
+                                  Assert.Equal("verarbeitet: " & (second + 317) & " Byte", m.Label3.Text)
                               End Sub)
+        Assert.Contains("img_1_" & second & ".jpg", p.Messages(2))
         Dim saved As Byte() = IO.File.ReadAllBytes(Path.Combine(folder, "img_1_5000.jpg"))
         Assert.Equal(New Byte() {255, 217}, saved.Skip(saved.Length - 2))
         Using image As Image = image.FromStream(New MemoryStream(saved))

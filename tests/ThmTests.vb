@@ -16,10 +16,11 @@ Public Class ThmTests
     End Function
 
     ''' <summary>Runs the program and script in the THM window, opened with "thm erzeugen".</summary>
-    Private Sub InThmWindow(script As Action(Of thmerzeug), ParamArray answers() As Object)
+    Private Function InThmWindow(script As Action(Of thmerzeug), ParamArray answers() As Object) As Program
         Dim p As New Program(New Object() {New Action(Of Form)(Sub(f) script(DirectCast(f, thmerzeug)))}.Concat(answers).ToArray())
         p.Start(ExiftoolPath, Sub(m) m.Button8.PerformClick())
-    End Sub
+        Return p
+    End Function
 
     <Fact>
     Public Sub MakesThmsForSelectedCrwsWithoutOne()
@@ -52,6 +53,23 @@ Public Class ThmTests
         Assert.Contains("Canon EOS 10D", Exiftool("-s -Model """ & Path.Combine(folder, "A.THM") & """"))
         Assert.Equal(Filler(10), File.ReadAllBytes(Path.Combine(folder, "c.THM")))
         Assert.Equal(Filler(10), File.ReadAllBytes(Path.Combine(folder, "d.thm")))
+    End Sub
+
+    <Fact>
+    Public Sub SaysWhenExiftoolCannotBeRun()
+        File.WriteAllBytes(Path.Combine(folder, "e.crw"), Crw({&H2005S}, Filler(100)))
+        Dim p As Program = InThmWindow(Sub(t)
+                                           ' As after "Pfad löschen" in the help window.
+                                           WindowsApplication1.My.MySettings.Default.exiftool = ""
+                                           ChooseFolder(t)
+                                           t.lstFiles.SetSelected(0, True)
+                                           t.Button2.PerformClick()
+                                           Do While t.BackgW1.IsBusy
+                                               Application.DoEvents()
+                                           Loop
+                                           t.Button1.PerformClick()
+                                       End Sub, "OK")
+        Assert.NotEmpty(p.Messages.Single())
     End Sub
 
     <Fact>

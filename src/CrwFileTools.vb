@@ -3,40 +3,40 @@ Imports System.IO
 
 Module CrwFileTools
     Public Sub crwretten(ByVal startjpg As Integer, ByVal jpgname As String, ByVal crwname As String)
-        Dim FatInt2 As Integer
-        Dim FatShort1 As Short = &H2005
-        Dim FatShort2 As Short = &H2007
-        Dim FatShort3 As Short = &H300A
+        Dim FatWert As Integer
+        Dim FatRawTyp As Short = &H2005
+        Dim FatJpgTyp As Short = &H2007
+        Dim FatMetaTyp As Short = &H300A
 
         Dim datei As FileStream
         Dim Tempmetadaten() As Byte
-        Dim tempbyteArray() As Byte
-        Dim tempshort As Short
+        Dim jpgdaten() As Byte
+        Dim eintraege As Short
         Dim rawdateigroesse As Integer
-        Dim tempjpg(startjpg - 1) As Byte
+        Dim crwdaten(startjpg - 1) As Byte
 
         'neues CRW schreiben
 
-        Array.Copy(My.Forms.main.fileContents, 0, tempjpg, 0, startjpg)
+        Array.Copy(My.Forms.main.fileContents, 0, crwdaten, 0, startjpg)
         rawdateigroesse = startjpg - 26
 
         'jpg lesen:
-        tempbyteArray = My.Computer.FileSystem.ReadAllBytes(jpgname)
-        rawdateigroesse = rawdateigroesse + tempbyteArray.Length
+        jpgdaten = My.Computer.FileSystem.ReadAllBytes(jpgname)
+        rawdateigroesse = rawdateigroesse + jpgdaten.Length
 
-        ReDim Preserve tempjpg(startjpg - 1 + tempbyteArray.Length)
-        Array.Copy(tempbyteArray, 0, tempjpg, startjpg, tempbyteArray.Length)
+        ReDim Preserve crwdaten(startjpg - 1 + jpgdaten.Length)
+        Array.Copy(jpgdaten, 0, crwdaten, startjpg, jpgdaten.Length)
 
         'dann Rest schreiben:
         Tempmetadaten = My.Resources.metadaten
 
-        ReDim Preserve tempjpg(startjpg - 1 + tempbyteArray.Length + Tempmetadaten.Length)
-        Array.Copy(Tempmetadaten, 0, tempjpg, startjpg + tempbyteArray.Length, Tempmetadaten.Length)
+        ReDim Preserve crwdaten(startjpg - 1 + jpgdaten.Length + Tempmetadaten.Length)
+        Array.Copy(Tempmetadaten, 0, crwdaten, startjpg + jpgdaten.Length, Tempmetadaten.Length)
 
-        My.Computer.FileSystem.WriteAllBytes(crwname, tempjpg, False)
+        My.Computer.FileSystem.WriteAllBytes(crwname, crwdaten, False)
 
         'Rawdateigröße um Metadaten erweitern:
-        rawdateigroesse = rawdateigroesse + 6142 'OffSet für DirectoryLänge hinzufügen
+        rawdateigroesse = rawdateigroesse + Tempmetadaten.Length 'OffSet für DirectoryLänge hinzufügen
 
         'Metadaten anhängen:
         datei = New FileStream(crwname, FileMode.Append)
@@ -44,31 +44,31 @@ Module CrwFileTools
 
         '.tag schreiben:
         '"Root-Directory entry":
-        tempshort = 3
-        binWriter.Write(tempshort)
+        eintraege = 3
+        binWriter.Write(eintraege)
 
         '  "Camera-specific image information: ":
-        binWriter.Write(FatShort1)           '2 Byte
-        FatInt2 = startjpg - 26
-        binWriter.Write(FatInt2)             '4 Byte
-        FatInt2 = 0
-        binWriter.Write(FatInt2)             '4 Byte
+        binWriter.Write(FatRawTyp)           '2 Byte
+        FatWert = startjpg - 26
+        binWriter.Write(FatWert)             '4 Byte
+        FatWert = 0
+        binWriter.Write(FatWert)             '4 Byte
 
-        binWriter.Write(FatShort2)           '2 Byte
+        binWriter.Write(FatJpgTyp)           '2 Byte
 
-        FatInt2 = tempbyteArray.Length
-        binWriter.Write(FatInt2)             '4 Byte
-        FatInt2 = startjpg - 26
-        binWriter.Write(FatInt2)             '4 Byte
+        FatWert = jpgdaten.Length
+        binWriter.Write(FatWert)             '4 Byte
+        FatWert = startjpg - 26
+        binWriter.Write(FatWert)             '4 Byte
 
-        binWriter.Write(FatShort3)           '2 Byte
-        FatInt2 = 6142
-        binWriter.Write(FatInt2)             '4 Byte
+        binWriter.Write(FatMetaTyp)          '2 Byte
+        FatWert = Tempmetadaten.Length
+        binWriter.Write(FatWert)             '4 Byte
 
         ' Entry offsets count from byte 26, the end of the fixed header, so 26 is subtracted
         ' throughout.
-        FatInt2 = startjpg + tempbyteArray.Length - 26
-        binWriter.Write(FatInt2)             '4 Byte
+        FatWert = startjpg + jpgdaten.Length - 26
+        binWriter.Write(FatWert)             '4 Byte
 
         'rawdateigröße einfügen:
         binWriter.Write(rawdateigroesse)     '4 Byte
@@ -88,9 +88,9 @@ Module CrwFileTools
         Dim merker As Byte
         Dim starttiff(25) As Byte
         Dim die_Datei() As Byte
-        Dim die_Datei1 As Image
+        Dim bild As Image
 
-        die_Datei1 = Nothing
+        bild = Nothing
 
         If Not (raw Is Nothing) Then
             'scannen nach "HEAPCCDR":
@@ -102,7 +102,7 @@ Module CrwFileTools
             Next merker
             If erg <> 745 Then
                 raw.Close()
-                Return die_Datei1
+                Return bild
             End If
             '"offset address of root directory" incl. Entry Anzahl:
             Dim x As Long = raw.BaseStream.Length
@@ -116,7 +116,7 @@ Module CrwFileTools
             wort = raw.ReadInt16()
             If wort = 0 Then
                 raw.Close()
-                Return die_Datei1
+                Return bild
             End If
             ' Only six entries fit in info; further entries are ignored.
             If wort > info.GetUpperBound(0) + 1 Then
@@ -140,30 +140,30 @@ Module CrwFileTools
             Next merker
             If N = 255 Then
                 raw.Close()
-                Return die_Datei1
+                Return bild
             End If
             ' The size must be positive, the offset non-negative and the block must end inside the
             ' file; CLng keeps the sum from overflowing Integer.
             If info(N, 1) <= 0 OrElse info(N, 2) < 0 OrElse CLng(info(N, 2)) + 26 + info(N, 1) > x Then
                 raw.Close()
-                Return die_Datei1
+                Return bild
             End If
             ReDim die_Datei(info(N, 1) - 1)               'Array auf Länge der gewünschten Datei skalieren
             ' The stream wraps die_Datei itself, so bytes read into the array later are seen
             ' through it. Image.FromStream needs the stream open while the image is in use, so it
             ' is not closed here.
-            Dim die_Datei11 As MemoryStream = New MemoryStream(die_Datei)
+            Dim datenstrom As MemoryStream = New MemoryStream(die_Datei)
             '"Camera-specific imaage information" lesen:
             raw.BaseStream.Position = info(N, 2) + 26
             raw.Read(die_Datei, 0, info(N, 1))
             raw.Close()
 
-            die_Datei1 = Image.FromStream(die_Datei11)
+            bild = Image.FromStream(datenstrom)
 
-            Return die_Datei1
+            Return bild
         End If
 
-        Return die_Datei1
+        Return bild
     End Function
 
     Public Sub crwanzeigen(ByVal datei As String)

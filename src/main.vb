@@ -12,8 +12,7 @@
         If dname = "" Then fileContents = Nothing : Exit Sub
         Label1.Text = "geladen: " & dname
         fileContents = My.Computer.FileSystem.ReadAllBytes(dname)
-        Dim sizz As Long = fileContents.Length
-        Label2.Text = "gelesen: " & CStr(sizz) & " Byte"
+        Label2.Text = "gelesen: " & fileContents.Length & " Byte"
         Button3.Enabled = True
         Label3.Text = "0 Byte verarbeitet"
         Label4.Text = "kein jpg gefunden"
@@ -27,18 +26,18 @@
         On Error Resume Next
 
         Dim jpgsig As String, jpgzwischen As System.Drawing.Image, jpgori As System.Drawing.Image, outname As String
-        Dim vrglf As Byte(), crcnt As Integer, i As Long, thjp As String, vrgsig As String
-        Dim ending As System.IO.FileInfo, part As Byte(), jpgf As Long, k As Byte
+        Dim crcnt As Integer, i As Long, thjp As String, vrgsig As String
+        Dim quelldatei As System.IO.FileInfo, part As Byte(), jpgf As Long
         jpgsig = Chr(255) & Chr(216) & Chr(255)
-        Dim lf(2) As Byte: lf(0) = 0 : lf(1) = 0 : lf(2) = 0 : vrglf = lf : k = 0
+        Dim vrglf(2) As Byte
         Label3.Text = "0 Byte verarbeitet"
         Label4.Text = "kein jpg gefunden"
         Label5.Text = "gespeichert als:"
         Me.Refresh()
 
-        ending = My.Computer.FileSystem.GetFileInfo(dname)
+        quelldatei = My.Computer.FileSystem.GetFileInfo(dname)
         ' One temp file beside the source, rewritten for each hit.
-        thjp = System.IO.Path.Combine(ending.DirectoryName, "$crw_tmp.jpg")
+        thjp = System.IO.Path.Combine(quelldatei.DirectoryName, "$crw_tmp.jpg")
         jpgf = fileContents.Length
         If jpgf < 100 Then Exit Sub
         crcnt = 0
@@ -68,13 +67,13 @@
                     PictureBox1.Image = Nothing
                 End If
                 If mb = MsgBoxResult.Ok Then
-                    outname = ending.Name
+                    outname = quelldatei.Name
                     ' The extension becomes "_" and the offset is appended, so "IMG_1.CRW" with a
                     ' hit at 5000 is saved as "IMG_1_5000.jpg".
-                    outname = Replace(outname, ending.Extension, "_")
+                    outname = Replace(outname, quelldatei.Extension, "_")
                     outname = outname & i
                     Err.Clear()
-                    My.Computer.FileSystem.WriteAllBytes(System.IO.Path.Combine(ending.DirectoryName, outname & ".jpg"), part, False)
+                    My.Computer.FileSystem.WriteAllBytes(System.IO.Path.Combine(quelldatei.DirectoryName, outname & ".jpg"), part, False)
                     If Err.Number = 0 Then Label5.Text = "gepeichert als: " & outname & ".jpg" Else MsgBox(Err.Description, MsgBoxStyle.Critical)
                     Label5.Refresh()
                 End If
@@ -99,11 +98,9 @@
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim dno As String
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.ShowDialog()
-        dno = OpenFileDialog1.FileName
-        CrwFileTools.crwanzeigen(dno)
+        CrwFileTools.crwanzeigen(OpenFileDialog1.FileName)
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -120,10 +117,8 @@
         InitializeComponent()
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
-        Dim fex As Boolean
-        fex = My.Computer.FileSystem.FileExists(My.Settings.exiftool)
         ' A stored path that no longer exists is cleared so the user is asked again.
-        If fex = False Then My.Settings.exiftool = ""
+        If Not My.Computer.FileSystem.FileExists(My.Settings.exiftool) Then My.Settings.exiftool = ""
         If My.Settings.exiftool = "" Then
             MsgBox("Um die volle Funktionalität nutzen zu können," & vbCr & "ist der Pfad zum ExifTool erforderlich", MsgBoxStyle.Information, "ExifTool")
             OpenFileDialog1.FileName = "exiftool.exe"

@@ -38,9 +38,8 @@ Public Class crwrett
             ' TrimEnd strips any trailing C, R or W in either case, so "IMG_0001.CRW" becomes
             ' "IMG_0001." and then "IMG_0001.THM".
             Dim myEXIFfrom As String = main.dname.TrimEnd("CRWcrw".ToCharArray()) & "THM"
-            Dim objFS3 As Boolean = My.Computer.FileSystem.FileExists(myEXIFfrom)
 
-            If objFS3 Then
+            If My.Computer.FileSystem.FileExists(myEXIFfrom) Then
                 Dim myaction As String = My.Settings.exiftool & " -tagsfromfile """ & myEXIFfrom & """ -overwrite_original """ & savename & """"
 
                 ' Wait for exiftool to finish, since the next call rewrites the same file.

@@ -16,12 +16,12 @@ Public Class thmerzeug
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
         bkcol = Me.lstFiles.BackColor
         ' The order sets the image indices: 0 drive, 1 closed folder, 2 open folder, 3 root.
-        Dim imgList As Object = New ImageList
+        Dim imgList As New ImageList
         With imgList.Images
             .Add(My.Resources.FLOPPY)
             .Add(My.Resources.CLSDFOLD)
             .Add(My.Resources.OPENFOLD)
-            .add(My.Resources.ARBPL)
+            .Add(My.Resources.ARBPL)
         End With
         Me.TreeFiles.ImageList = imgList
         Me.TreeFiles.PathSeparator = System.IO.Path.DirectorySeparatorChar
@@ -64,11 +64,8 @@ Public Class thmerzeug
         Dim SelectedCount As Int16 ' Selected files
         Dim lfile As FileInfo
         Dim lfiles() As FileInfo
-        ' This local shadows the field of the same name, so inside this method thmflag means
-        ' "process this file", not the THM list filter.
-        Dim thmflag As Boolean = True
+        Dim verarbeiten As Boolean = True
         Dim thmfile As String
-        Dim thmex As Boolean
         Dim b As Bitmap
         Dim g As System.Drawing.Graphics
         Dim cl As String
@@ -100,16 +97,15 @@ Public Class thmerzeug
             If lfile.Extension.ToUpper = ".THM" Then
                 Label1.Text = "Status: " & lfile.Name & " kann nicht verarbeitet werden"
                 Label1.Refresh()
-                thmflag = False
+                verarbeiten = False
             End If
             thmfile = System.IO.Path.Combine(lfile.DirectoryName, System.IO.Path.GetFileNameWithoutExtension(lfile.FullName) & ".THM")
-            thmex = My.Computer.FileSystem.FileExists(thmfile)
-            If thmex Then
+            If My.Computer.FileSystem.FileExists(thmfile) Then
                 Label1.Text = "Status: " & lfile.Name & " nicht verarbeitet, .THM ist schon vorhanden"
                 Label1.Refresh()
-                thmflag = False
+                verarbeiten = False
             End If
-            If thmflag Then
+            If verarbeiten Then
                 Label1.Text = "Status: " & lfile.Name & " verarbeitet"
                 Label1.Refresh()
 
@@ -133,10 +129,9 @@ Public Class thmerzeug
                 g.DrawImage(b, 0, 0, B2.Width + 1, B2.Height + 1)
                 g.Dispose()
                 b.Dispose()
-                jpeg = B2
                 ' The JPEG must exist before the command runs, because the tool writes the tags
                 ' into this file in place.
-                jpeg.Save(thmfile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                B2.Save(thmfile, System.Drawing.Imaging.ImageFormat.Jpeg)
                 B2.Dispose()
                 Application.DoEvents()
                 ' create the thm
@@ -153,7 +148,7 @@ Public Class thmerzeug
 
             End If
             ' Reset so a skip for one file does not carry over to the next.
-            thmflag = True
+            verarbeiten = True
             Me.Refresh()
             Application.DoEvents()
             ' stopthm is set by Button1 during a DoEvents call and checked once per file, so the

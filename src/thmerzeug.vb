@@ -311,7 +311,7 @@ Public Class thmerzeug
                 Dim subsubDir As System.IO.DirectoryInfo
                 Dim subsubdirectoryArray() As System.IO.FileSystemInfo
                 Try
-                    subsubDir = New System.IO.DirectoryInfo(System.IO.Path.Combine(NodePath(dirNode), dir.Name))
+                    subsubDir = New System.IO.DirectoryInfo(dir.FullName)
                     subsubdirectoryArray = subsubDir.GetFileSystemInfos
                     dirInfo.GetDirectories(dir.Name)
                     ' A "*" is added only when the child has a subfolder, so empty folders show no
